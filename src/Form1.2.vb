@@ -9,15 +9,187 @@ Partial Public Class Form1
 
     'my global variables
 
-    ''' <summary>
-    ''' ByRef passes a pointer to the structure, as ShellExecuteEx expects. The function returns
-    ''' nonzero on success.
-    ''' </summary>
-    <DllImport("shell32.dll", EntryPoint:="ShellExecuteEx")>
-    Private Shared Function ShellExecute(ByRef s As SHELLEXECUTEINFO) As Integer
+    'my functions
+
+    'show an error message box
+    Public Sub showError(ByVal errorMessage As String)
+        MsgBox(errorMessage, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Error")
+    End Sub
+
+    'set a control's text (the index thread calls this through Invoke)
+    Public Sub displayProgress(ByVal myControl As Control, ByVal myText As String)
+        myControl.Text = myText
+    End Sub
+
+    Private Sub ButtonFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonFolder.Click
+        If Me.FolderBrowserDialog1.ShowDialog() = DialogResult.OK Then
+            Me.ComboBoxFolder.Text = Me.FolderBrowserDialog1.SelectedPath
+        End If
+    End Sub
+
+    Private Sub ButtonStop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonStop.Click
+        stopSearch = True
+    End Sub
+
+    Private Sub ButtonSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSearch.Click
+        Dim searchFolderPath As String = Me.ComboBoxFolder.Text.Trim
+        If searchFolderPath.Equals("") Then
+            MsgBox("Please select a folder", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly)
+            Exit Sub
+        End If
+        If Not Directory.Exists(searchFolderPath) Then
+            MsgBox("The folder does not exist: " & searchFolderPath, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly)
+            Exit Sub
+        End If
+        If Me.ComboBoxFilename.Text.Trim.Equals("") Then Me.ComboBoxFilename.Text = "*.*"
+
+        'keep the folder, name and text at the top of their history
+        addToHistory(Me.ComboBoxFolder, searchFolderPath)
+        addToHistory(Me.ComboBoxFilename, Me.ComboBoxFilename.Text.Trim)
+        If Not Me.ComboBoxText.Text.Equals("") Then addToHistory(Me.ComboBoxText, Me.ComboBoxText.Text)
+
+        stopSearch = False
+        countFilesSearched = 0
+        countFoldersSearched = 0
+        countFilesFound = 0
+        'new results are listed in the order they are found
+        m_SortingColumn = Nothing
+        Me.ListViewResults.ListViewItemSorter = Nothing
+        Me.ListViewResults.Items.Clear()
+        Me.LabelFoundCount.Text = "0 files found"
+        Me.PictureBoxFound.Visible = False
+        Me.PictureBoxNotFound.Visible = False
+        Me.PictureBoxScanning.Visible = True
+        Me.ButtonSearch.Visible = False
+        Me.ButtonStop.Visible = True
+
+        searchFolder(searchFolderPath, wildcardToRegex(Me.ComboBoxFilename.Text.Trim))
+
+        Me.ButtonStop.Visible = False
+        Me.ButtonSearch.Visible = True
+        Me.PictureBoxScanning.Visible = False
+        Me.PictureBoxFound.Visible = countFilesFound > 0
+        Me.PictureBoxNotFound.Visible = countFilesFound = 0
+        Me.LabelSearchProgress.Text = IIf(stopSearch, "Search stopped: ", "Search finished: ") & countFilesSearched & " files in " & countFoldersSearched & " folders searched"
+    End Sub
+
+    'search a folder (and its subfolders when chosen), listing each file that meets every criterion
+    Private Sub searchFolder(ByVal folderPath As String, ByVal fileNamePattern As Regex)
+        Dim fileList As String()
+        Try
+            fileList = Directory.GetFiles(folderPath)
+        Catch ex As Exception
+            'a folder that may not be read is skipped
+            Exit Sub
+        End Try
+        countFoldersSearched += 1
+        Me.LabelSearchProgress.Text = "Searching: " & folderPath
+        Application.DoEvents()
+
+        For Each filePath As String In fileList
+            If stopSearch Then Exit Sub
+            countFilesSearched += 1
+            Try
+                Dim theFile As New FileInfo(filePath)
+                If fileNamePattern.IsMatch(theFile.Name) AndAlso isValidForAdditionalCriteria(theFile) AndAlso fileHoldsText(theFile) Then
+                    addSearchResult(theFile)
+                    If Me.CheckBoxStopWhenFound.Checked AndAlso countFilesFound >= Val(Me.TextBoxStopWhenFound.Text) Then stopSearch = True
+                End If
+            Catch ex As IOException
+            Catch ex As UnauthorizedAccessException
+            End Try
+            If countFilesSearched Mod 20 = 0 Then Application.DoEvents()
+        Next
+
+        If Me.CheckBoxSubdir.Checked Then
+            For Each subFolderPath As String In Directory.GetDirectories(folderPath)
+                If stopSearch Then Exit Sub
+                searchFolder(subFolderPath, fileNamePattern)
+            Next
+        End If
+    End Sub
+
+    'a wildcard file name (* and ?) as a pattern that ignores case, as on Windows; "*.*" is every file
+    Private Function wildcardToRegex(ByVal wildcard As String) As Regex
+        If wildcard.Equals("*.*") Then wildcard = "*"
+        Return New Regex("^" & Regex.Escape(wildcard).Replace("\*", ".*").Replace("\?", ".") & "$", RegexOptions.IgnoreCase)
     End Function
 
-    'my functions
+    'true when no text is searched for, or when the file may be searched and its content holds the text
+    Private Function fileHoldsText(ByVal theFile As FileInfo) As Boolean
+        Dim searchText As String = Me.ComboBoxText.Text
+        If searchText.Equals("") Then Return True
+        If Me.CheckBoxFileExtensions.Checked AndAlso Not Me.ListBoxFileExtensions.Items.Contains(theFile.Extension.ToLower) Then Return False
+        If Me.CheckBoxMaxFilesize.Checked AndAlso theFile.Length > Val(Me.TextBoxMaxFilesize.Text) * 1048576 Then Return False
+
+        Dim fileContent As String = File.ReadAllText(theFile.FullName)
+        If Me.CheckBoxCaseSensitive.Checked Then
+            Return fileContent.Contains(searchText)
+        End If
+        Return fileContent.IndexOf(searchText, StringComparison.OrdinalIgnoreCase) >= 0
+    End Function
+
+    'list a found file: name, folder, size and date modified, with its type's icon
+    Private Sub addSearchResult(ByVal theFile As FileInfo)
+        Dim resultItem As New ListViewItem(theFile.Name, getIconKey(theFile))
+        resultItem.SubItems.Add(theFile.DirectoryName)
+        'sizes and dates keep their values in Tag, so they sort as numbers and dates
+        resultItem.SubItems.Add(Format(Math.Ceiling(theFile.Length / 1024), "#,##0") & " KB").Tag = theFile.Length
+        resultItem.SubItems.Add(theFile.LastWriteTime.ToString("g")).Tag = theFile.LastWriteTime
+        Me.ListViewResults.Items.Add(resultItem)
+        countFilesFound += 1
+        Me.LabelFoundCount.Text = countFilesFound & " files found"
+    End Sub
+
+    'the ImageListIcons key of a file type's icon, extracted once per type; "general" where none comes back
+    Private Function getIconKey(ByVal theFile As FileInfo) As String
+        Dim iconKey As String = theFile.Extension.ToLower
+        If iconKeyArray IsNot Nothing AndAlso Array.IndexOf(iconKeyArray, iconKey) >= 0 Then Return iconKey
+
+        Dim iconIndex As Integer = 0
+        Dim iconHandle As IntPtr = ExtractAssociatedIcon(IntPtr.Zero, theFile.FullName, iconIndex)
+        If iconHandle = IntPtr.Zero Then Return "general"
+        Me.ImageListIcons.Images.Add(iconKey, Icon.FromHandle(iconHandle))
+        DestroyIcon(iconHandle)
+        If iconKeyArray Is Nothing Then
+            iconKeyArray = {iconKey}
+        Else
+            ReDim Preserve iconKeyArray(iconKeyArray.Length)
+            iconKeyArray(iconKeyArray.Length - 1) = iconKey
+        End If
+        Return iconKey
+    End Function
+
+    'put a value at the top of a combo box's history, without repeats
+    Private Sub addToHistory(ByVal historyBox As ComboBox, ByVal value As String)
+        For index As Integer = historyBox.Items.Count - 1 To 0 Step -1
+            If CStr(historyBox.Items(index)).ToLower.Equals(value.ToLower) Then historyBox.Items.RemoveAt(index)
+        Next
+        historyBox.Items.Insert(0, value)
+        historyBox.Text = value
+    End Sub
+
+    'a click on a column header sorts by it; a second click on the same column reverses the order
+    Private Sub ListViewResults_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles ListViewResults.ColumnClick
+        Dim sortOrder As SortOrder = SortOrder.Ascending
+        If Me.ListViewResults.Columns(e.Column) Is m_SortingColumn AndAlso CType(Me.ListViewResults.ListViewItemSorter, ListViewItemComparer).sortOrder = SortOrder.Ascending Then
+            sortOrder = SortOrder.Descending
+        End If
+        m_SortingColumn = Me.ListViewResults.Columns(e.Column)
+        Me.ListViewResults.ListViewItemSorter = New ListViewItemComparer(e.Column, sortOrder)
+        Me.ListViewResults.Sort()
+    End Sub
+
+    Private Sub ContextMenuOpenFile(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemOpenFile.Click
+        Dim itemSelected As System.Windows.Forms.ListViewItem = Me.ListViewResults.SelectedItems(0)
+        Dim myFile As String = Path.Combine(itemSelected.SubItems(1).Text, itemSelected.Text)
+        Try
+            'the file opens with the program its type is associated with
+            Process.Start(myFile)
+        Catch ex As Exception
+            showError("Error when trying to open the file:" & myFile & vbCr & vbCr & ex.Message)
+        End Try
+    End Sub
 
     'read configuration file
     Private Sub LoadConfig()
@@ -318,14 +490,14 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         ' saveConfig reports its own errors, so this confirmation appears even after a failed
         ' save.
         saveConfig()
         MsgBox("Settings saved")
     End Sub
 
-    Private Sub ButtonAddFileExtension_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ButtonAddFileExtension_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAddFileExtension.Click
         Dim newExtension As String = Me.TextBoxAddFileExtension.Text.Trim.ToLower
         'check for dot
         If Not newExtension.StartsWith(".") Then
@@ -393,14 +565,14 @@ Partial Public Class Form1
         Return 1
     End Function
 
-    Private Sub TextBoxAddFileExtension_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxAddFileExtension_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxAddFileExtension.MouseClick
         'check if the placeholder text is present, then erase it
         If Me.TextBoxAddFileExtension.Text = "enter extension" Then
             Me.TextBoxAddFileExtension.Text = ""
         End If
     End Sub
 
-    Private Sub ButtonRemoveFileExtension_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ButtonRemoveFileExtension_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonRemoveFileExtension.Click
         'remove selected file extension from the listbox
         If Me.ListBoxFileExtensions.SelectedIndex < 0 Then
             MsgBox("Please select an extension to remove")
@@ -419,7 +591,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub TextBoxStopWhenFound_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBoxStopWhenFound_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBoxStopWhenFound.TextChanged
         'allow only numeric characters
         validateTextBoxInput(Me.TextBoxStopWhenFound, "^[0-9]+$")
     End Sub
@@ -444,16 +616,16 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub TextBoxMaxFilesize_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBoxMaxFilesize_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBoxMaxFilesize.TextChanged
         'allow only numeric characters
         validateTextBoxInput(Me.TextBoxMaxFilesize, "^[0-9]+$")
     End Sub
 
-    Private Sub CheckBoxDateModified_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckBoxDateModified_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxDateModified.CheckedChanged
         enableDisableDateModifiedOptions()
     End Sub
 
-    Private Sub ComboBoxDateModified_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBoxDateModified_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxDateModified.SelectedIndexChanged
         enableDisableDateModifiedOptions()
     End Sub
 
@@ -499,11 +671,11 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub CheckBoxFileSize_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckBoxFileSize_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxFileSize.CheckedChanged
         enableDisableFilesizeOptions()
     End Sub
 
-    Private Sub ComboBoxFilesizeChoose_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBoxFilesizeChoose_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxFilesizeChoose.SelectedIndexChanged
         enableDisableFilesizeOptions()
     End Sub
 
@@ -658,14 +830,14 @@ Partial Public Class Form1
 
 
 
-    Private Sub ListViewResults_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub ListViewResults_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListViewResults.MouseClick
         If e.Button = Windows.Forms.MouseButtons.Right Then
             ' e.Location is relative to the list, which is the control the menu is shown against.
             Me.ContextMenuStripResults.Show(Me.ListViewResults, e.Location)
         End If
     End Sub
 
-    Private Sub ContextMenuOpenFolder(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ContextMenuOpenFolder(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemOpenFolder.Click
         Dim itemSelected As System.Windows.Forms.ListViewItem = Me.ListViewResults.SelectedItems(0)
         ' Column 1 holds the folder and column 0 the file name.
         Dim myPath As String = itemSelected.SubItems(1).Text
@@ -677,7 +849,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub ContextMenuCopyPath(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ContextMenuCopyPath(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemCopyPath.Click
         Dim itemSelected As System.Windows.Forms.ListViewItem = Me.ListViewResults.SelectedItems(0)
         Dim myPath As String = itemSelected.SubItems(1).Text
         Try
@@ -704,7 +876,7 @@ Partial Public Class Form1
         ShellExecute(Info)
     End Sub
 
-    Private Sub ContextMenuShowProperties(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ContextMenuShowProperties(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemProperties.Click
         Dim itemSelected As System.Windows.Forms.ListViewItem = Me.ListViewResults.SelectedItems(0)
         Dim myPath As String = itemSelected.SubItems(1).Text
         Dim myFilename As String = ListViewResults.SelectedItems(0).Text
@@ -717,17 +889,17 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub clearTextBoxFind(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub clearTextBoxFind(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripTextBoxFind.Click
         Me.ToolStripTextBoxFind.Text = ""
     End Sub
 
-    Private Sub setFindTextDefault(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub setFindTextDefault(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemFind.DropDownOpened
         ' This is the same placeholder text that clearTextBoxFind erases.
         Me.ToolStripTextBoxFind.Text = "Enter file name"
     End Sub
 
     'findInList: select the first result whose file name contains the entered text
-    Private Sub findInList(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub findInList(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ToolStripTextBoxFind.KeyDown
         'trim the text
         Me.ToolStripTextBoxFind.Text = Me.ToolStripTextBoxFind.Text.Trim
         If e.KeyCode = Keys.Enter Then
@@ -769,11 +941,37 @@ Partial Public Class Form1
         Return BitConverter.ToString(ByteHash).Replace("-", "")
     End Function
 
-    Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         Process.Start("http://www.softwarehome.example/check_updates.php?app_version=1.5.0")
     End Sub
 
-    Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
         Process.Start("http://www.softwarehome.example/faq.php")
     End Sub
+End Class
+
+'sorts the results by one column; sizes and dates by the values kept in their Tag
+Public Class ListViewItemComparer
+    Implements IComparer
+
+    Public sortColumn As Integer
+    Public sortOrder As SortOrder
+
+    Public Sub New(ByVal column As Integer, ByVal order As SortOrder)
+        sortColumn = column
+        sortOrder = order
+    End Sub
+
+    Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
+        Dim subItemX As ListViewItem.ListViewSubItem = CType(x, ListViewItem).SubItems(sortColumn)
+        Dim subItemY As ListViewItem.ListViewSubItem = CType(y, ListViewItem).SubItems(sortColumn)
+        Dim result As Integer
+        If subItemX.Tag IsNot Nothing Then
+            result = CType(subItemX.Tag, IComparable).CompareTo(subItemY.Tag)
+        Else
+            result = String.Compare(subItemX.Text, subItemY.Text, True)
+        End If
+        If sortOrder = SortOrder.Descending Then result = -result
+        Return result
+    End Function
 End Class

@@ -5,7 +5,7 @@ Imports System.Data.SQLite
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         Dim configFilename As String = Application.StartupPath & "\" & Me.configFilename
         Dim userConfigFileName As String
         userConfigFileName = configFilePath & Me.configFilename
@@ -18,6 +18,11 @@ Partial Public Class Form1
                 ' deleted first. File.Delete does not fail when the file is missing.
                 File.Delete(userConfigFileName)
                 File.Copy(configFilename, userConfigFileName)
+                'the defaults replace the lists instead of adding to them
+                Me.ComboBoxFolder.Items.Clear()
+                Me.ComboBoxFilename.Items.Clear()
+                Me.ComboBoxText.Items.Clear()
+                Me.ListBoxFileExtensions.Items.Clear()
                 LoadConfig()
                 MsgBox("Default settings loaded")
             Catch ex As Exception
@@ -123,7 +128,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub CheckBoxIndexing_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckBoxIndexing_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxIndexing.CheckedChanged
         If CheckBoxIndexing.Checked Then
             startIndexing(2000)
         Else
@@ -247,8 +252,41 @@ Partial Public Class Form1
         TimerIndex.Enabled = False
     End Sub
 
-    Private Sub TimerIndex_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TimerIndex_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerIndex.Tick
         itsTimeToIndex(0)
+    End Sub
+
+    Private Sub TimerLoadDrives_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerLoadDrives.Tick
+        'a drive whose first index has finished then reads "Last Indexed" and its next cycle is incremental
+        If CheckBoxIndexing.Checked Then loadDrives()
+    End Sub
+
+    Private Sub CheckBoxIndexingShowDetails_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxIndexingShowDetails.CheckedChanged
+        LabelIndexProgress.Visible = CheckBoxIndexingShowDetails.Checked
+    End Sub
+
+    Private Sub CheckBoxKeepIndexing_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxKeepIndexing.CheckedChanged
+        If CheckBoxKeepIndexing.Checked And CheckBoxIndexing.Checked Then
+            createStartupShortcut()
+        Else
+            removeStartupShortcut()
+        End If
+        saveIndexConfig()
+    End Sub
+
+    Private Sub MenuSysTrayOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuSysTrayOpen.Click
+        Me.Show()
+        Me.WindowState = FormWindowState.Normal
+        Me.Activate()
+    End Sub
+
+    Private Sub MenuSysTrayPause_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuSysTrayPause.Click
+        CheckBoxIndexing.Checked = Not CheckBoxIndexing.Checked
+    End Sub
+
+    Private Sub MenuSysTrayClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuSysTrayClose.Click
+        closeIndexerSelected = True
+        Me.Close()
     End Sub
 
     Private Sub itsTimeToIndex(ByVal milisecondsToWait As Integer)
@@ -685,5 +723,175 @@ Partial Public Class Form1
 
     End Function
 
+    Private Sub beginTransaction()
+        transactionGlobal = connGlobal.BeginTransaction()
+    End Sub
 
+    Private Sub commitTransaction()
+        transactionGlobal.Commit()
+    End Sub
+
+    'the directory row of a path (stored lowercased); dirId is -1 where there is none
+    Private Function getDirectoryIndexByPath(ByVal path As String, ByVal conn As SQLiteConnection, ByVal cmd As SQLiteCommand) As DirectoryIndex
+        Dim dirIndex As New DirectoryIndex
+        dirIndex.dirId = -1
+
+        cmd = conn.CreateCommand()
+        cmd.CommandText = "SELECT dir_id, dir_checksum, dir_initial_index_complete, dir_last_index_date, dir_length_in_bytes, dir_file_count, dir_folder_count FROM directory WHERE dir_path = @dirPath"
+        cmd.Parameters.AddWithValue("@dirPath", path.ToLower)
+        Dim readDir As SQLiteDataReader = cmd.ExecuteReader
+        If readDir.Read() Then
+            dirIndex.dirId = CLng(readDir.Item("dir_id"))
+            dirIndex.dirChecksum = CStr(readDir.Item("dir_checksum"))
+            dirIndex.dirInitialIndexComplete = CStr(readDir.Item("dir_initial_index_complete"))
+            'the '' written by createDirectory means never indexed
+            If Not CStr(readDir.Item("dir_last_index_date")).Equals("") Then
+                dirIndex.dirLastIndexDate = Date.ParseExact(CStr(readDir.Item("dir_last_index_date")), "yyyy-MM-dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
+            End If
+            dirIndex.dirLengthInBytes = CLng(readDir.Item("dir_length_in_bytes"))
+            dirIndex.dirFileCount = CLng(readDir.Item("dir_file_count"))
+            dirIndex.dirFolderCount = CLng(readDir.Item("dir_folder_count"))
+        End If
+        readDir.Close()
+        cmd.Dispose()
+
+        Return dirIndex
+    End Function
+
+    'save a folder's checksum, index date and totals, and mark its index complete
+    Private Sub updateDirectory(ByVal dirId As Long, ByVal dirChecksum As String, ByVal lastIndexDate As Date, ByVal lengthInBytes As Long, ByVal fileCount As Long, ByVal folderCount As Long)
+        cmdGlobal = connGlobal.CreateCommand()
+        cmdGlobal.CommandText = "UPDATE directory SET dir_checksum = @dirChecksum, dir_initial_index_complete = 'Y', dir_last_index_date = @lastIndexDate, dir_length_in_bytes = @lengthInBytes, dir_file_count = @fileCount, dir_folder_count = @folderCount WHERE dir_id = @dirId"
+        cmdGlobal.Parameters.AddWithValue("@dirChecksum", dirChecksum)
+        cmdGlobal.Parameters.AddWithValue("@lastIndexDate", lastIndexDate.ToString("yyyy-MM-dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture))
+        cmdGlobal.Parameters.AddWithValue("@lengthInBytes", lengthInBytes)
+        cmdGlobal.Parameters.AddWithValue("@fileCount", fileCount)
+        cmdGlobal.Parameters.AddWithValue("@folderCount", folderCount)
+        cmdGlobal.Parameters.AddWithValue("@dirId", dirId)
+        cmdGlobal.ExecuteNonQuery()
+        cmdGlobal.Parameters.Clear()
+
+        dbModificationsCount += 1
+    End Sub
+
+    'remove the subfolders of a folder that are gone from disk, with their subtrees and files
+    Private Sub removeDeletedDirs(ByVal fatherId As Long, ByVal directoryList As String())
+        Dim existingDirs As New List(Of String)
+        Dim deletedDirs As New List(Of String)
+        For Each directoryPath As String In directoryList
+            existingDirs.Add(directoryPath.ToLower)
+        Next
+
+        cmdGlobal = connGlobal.CreateCommand()
+        cmdGlobal.CommandText = "SELECT dir_path FROM directory WHERE father_dir_id = @fatherId"
+        cmdGlobal.Parameters.AddWithValue("@fatherId", fatherId)
+        Dim readDirs As SQLiteDataReader = cmdGlobal.ExecuteReader
+        While readDirs.Read()
+            If Not existingDirs.Contains(CStr(readDirs.Item("dir_path"))) Then deletedDirs.Add(CStr(readDirs.Item("dir_path")))
+        End While
+        readDirs.Close()
+
+        For Each deletedDir As String In deletedDirs
+            cmdGlobal = connGlobal.CreateCommand()
+            cmdGlobal.CommandText = "DELETE FROM file WHERE dir_id IN (SELECT dir_id FROM directory WHERE dir_path = @dirPath OR substr(dir_path, 1, length(@subPath)) = @subPath);" & _
+                "DELETE FROM directory WHERE dir_path = @dirPath OR substr(dir_path, 1, length(@subPath)) = @subPath"
+            cmdGlobal.Parameters.AddWithValue("@dirPath", deletedDir)
+            cmdGlobal.Parameters.AddWithValue("@subPath", deletedDir & Path.DirectorySeparatorChar)
+            cmdGlobal.ExecuteNonQuery()
+            cmdGlobal.Parameters.Clear()
+            dbModificationsCount += 1
+        Next
+    End Sub
+
+    'replace the file rows of a folder
+    Private Sub updateFiles(ByVal dirId As Long, ByVal fileList As String())
+        cmdGlobal = connGlobal.CreateCommand()
+        cmdGlobal.CommandText = "DELETE FROM file WHERE dir_id = @dirId"
+        cmdGlobal.Parameters.AddWithValue("@dirId", dirId)
+        cmdGlobal.ExecuteNonQuery()
+        cmdGlobal.Parameters.Clear()
+        dbModificationsCount += 1
+
+        insertFiles(dirId, "", fileList)
+    End Sub
+
+    'bytes, files and folders directly in a folder, in that order
+    Private Function getDirectoryInfoTopDirectoryOnly(ByVal path As String) As Long()
+        Dim dirInfo() As Long = {0, 0, 0}
+        For Each filePath As String In Directory.GetFiles(path)
+            dirInfo(0) += New FileInfo(filePath).Length
+            dirInfo(1) += 1
+        Next
+        dirInfo(2) = Directory.GetDirectories(path).Length
+        Return dirInfo
+    End Function
+
+    'add a folder's whole subtree (bytes, files, folders) into dirLengthInBytes, dirFileCount and dirFolderCount
+    Private Sub getDirectoryInfoAllSubdirs(ByVal path As String)
+        Dim dirInfo() As Long = getDirectoryInfoTopDirectoryOnly(path)
+        dirLengthInBytes += dirInfo(0)
+        dirFileCount += dirInfo(1)
+        dirFolderCount += dirInfo(2)
+        For Each directoryPath As String In Directory.GetDirectories(path)
+            Try
+                getDirectoryInfoAllSubdirs(directoryPath)
+            Catch ex As UnauthorizedAccessException
+
+            End Try
+        Next
+    End Sub
+
+    'the totals stored for a folder's direct subfolders (bytes, files, folders)
+    Private Function getDirLengthInfoFromDb(ByVal dirId As Long) As Long()
+        cmdGlobal = connGlobal.CreateCommand()
+        cmdGlobal.CommandText = "SELECT ifnull(sum(dir_length_in_bytes), 0), ifnull(sum(dir_file_count), 0), ifnull(sum(dir_folder_count), 0) FROM directory WHERE father_dir_id = @fatherId"
+        cmdGlobal.Parameters.AddWithValue("@fatherId", dirId)
+        Dim readTotals As SQLiteDataReader = cmdGlobal.ExecuteReader
+        readTotals.Read()
+        Dim dirInfo() As Long = {CLng(readTotals.Item(0)), CLng(readTotals.Item(1)), CLng(readTotals.Item(2))}
+        readTotals.Close()
+        cmdGlobal.Parameters.Clear()
+        Return dirInfo
+    End Function
+
+    'the startup shortcut, in the user's Startup folder
+    Private Function startupShortcutPath() As String
+        Dim wshShell As Object = CreateObject("WScript.Shell")
+        Return Path.Combine(wshShell.SpecialFolders("Startup"), "PCSearch.lnk")
+    End Function
+
+    'a shortcut that starts the program minimized when the user logs on, so indexing goes on
+    Private Sub createStartupShortcut()
+        Try
+            Dim wshShell As Object = CreateObject("WScript.Shell")
+            Dim startupShortcut As Object = wshShell.CreateShortcut(startupShortcutPath())
+            startupShortcut.TargetPath = Application.ExecutablePath
+            startupShortcut.Arguments = "-minimized"
+            startupShortcut.WorkingDirectory = Application.StartupPath
+            startupShortcut.Save()
+        Catch ex As Exception
+            showError("Error when trying to create the startup shortcut: " & ControlChars.Cr & ControlChars.Cr & ex.Message)
+        End Try
+    End Sub
+
+    Private Sub removeStartupShortcut()
+        Try
+            File.Delete(startupShortcutPath())
+        Catch ex As Exception
+            showError("Error when trying to remove the startup shortcut: " & ControlChars.Cr & ControlChars.Cr & ex.Message)
+        End Try
+    End Sub
+
+
+End Class
+
+'a row of the directory table
+Public Class DirectoryIndex
+    Public dirId As Long
+    Public dirChecksum As String
+    Public dirInitialIndexComplete As String
+    Public dirLastIndexDate As Date
+    Public dirLengthInBytes As Long
+    Public dirFileCount As Long
+    Public dirFolderCount As Long
 End Class

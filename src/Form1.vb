@@ -190,11 +190,124 @@ Partial Public Class Form1
     End Function
 
     ''' <summary>
+    ''' ShellExecuteEx's parameter block, in the shell's own field order.
+    ''' </summary>
+    <StructLayout(LayoutKind.Sequential)> _
+    Public Structure SHELLEXECUTEINFO
+        Public cbSize As Integer
+        Public fMask As Integer
+        Public hwnd As IntPtr
+        Public lpVerb As String
+        Public lpFile As String
+        Public lpParameters As String
+        Public lpDirectory As String
+        Public nShow As Integer
+        Public hInstApp As IntPtr
+        Public lpIDList As IntPtr
+        Public lpClass As String
+        Public hkeyClass As IntPtr
+        Public dwHotKey As Integer
+        Public hIcon As IntPtr
+        Public hProcess As IntPtr
+    End Structure
+
+    Public Const SW_SHOW As Integer = 5
+    Public Const SEE_MASK_INVOKEIDLIST As Integer = &HC
+
+    'sets a control's text; the index thread calls it through Invoke
+    Public Delegate Sub ChangeTextControlDelegate(ByVal myControl As Control, ByVal myText As String)
+
+    'the index thread's connection, command and transaction
+    Public connGlobal As SQLiteConnection
+    Public cmdGlobal As SQLiteCommand
+    Public transactionGlobal As SQLiteTransaction
+
+    ''' <summary>
     ''' InitializeComponent creates every control declared above; until it has run, those fields are
     ''' Nothing.
     ''' </summary>
     Public Sub New()
         InitializeComponent()
+    End Sub
+
+    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        Dim createdNew As Boolean
+        siMutex = New Mutex(True, "PCSearchSingleInstance", createdNew)
+        If Not createdNew Then
+            MsgBox("The program is already running")
+            programIsClosing = True
+            Me.Close()
+            Exit Sub
+        End If
+        minimizeOnStartup = My.Application.CommandLineArgs.Contains("-minimized")
+
+        configFilePath = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "PCSearch") & Path.DirectorySeparatorChar
+        configFilename = "PCSearch.cfg"
+        indexConfigfilename = "PCSearchIndex.cfg"
+        indexDbPath = configFilePath & "PCSearchIndex.db"
+        indexDbDataSource = "Data Source=" & indexDbPath
+
+        Try
+            'first run: the user's folder gets a copy of the default config shipped beside the program
+            Directory.CreateDirectory(configFilePath)
+            If Not File.Exists(configFilePath & configFilename) Then
+                File.Copy(Path.Combine(Application.StartupPath, configFilename), configFilePath & configFilename)
+            End If
+            createIndexTables()
+        Catch ex As Exception
+            showError("Error when trying to prepare the configuration folder: " & vbCr & vbCr & ex.Message)
+        End Try
+
+        'results: file name, folder, size, date modified
+        ListViewResults.Columns.Add("Name", 150)
+        ListViewResults.Columns.Add("Folder", 200)
+        ListViewResults.Columns.Add("Size", 70, HorizontalAlignment.Right)
+        ListViewResults.Columns.Add("Date modified", 110)
+        ListViewResults.SmallImageList = ImageListIcons
+
+        LoadConfig()
+        If Not File.Exists(configFilePath & indexConfigfilename) Then saveIndexConfig()
+        loadIndexConfig()
+
+        LabelOSName.Text = My.Computer.Info.OSFullName
+        LabelRam.Text = "RAM: " & Format(My.Computer.Info.TotalPhysicalMemory / 1073741824, "0.0") & " GB"
+        ToolTipHint.SetToolTip(LabelHint, "Use * for any characters and ? for one character." & vbCrLf & "Example: *.txt or report??.doc")
+    End Sub
+
+    Private Sub Form1_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        'started by the startup shortcut: go straight to the tray
+        If minimizeOnStartup Then Me.Hide()
+    End Sub
+
+    Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If Not programIsClosing Then
+            'while indexing is kept running, closing the window only hides it to the tray
+            If CheckBoxIndexing.Checked And CheckBoxKeepIndexing.Checked And Not closeIndexerSelected Then
+                e.Cancel = True
+                Me.Hide()
+                Exit Sub
+            End If
+            saveConfig()
+            'the index thread stops at its next check
+            programIsClosing = True
+            siMutex.ReleaseMutex()
+        End If
+        siMutex.Close()
+    End Sub
+
+    'create the index tables where missing
+    Private Sub createIndexTables()
+        Dim conn As New SQLiteConnection(indexDbDataSource)
+        conn.Open()
+        Dim cmd As SQLiteCommand = conn.CreateCommand()
+        cmd.CommandText = "CREATE TABLE IF NOT EXISTS directory (dir_id INTEGER PRIMARY KEY AUTOINCREMENT, dir_path TEXT, dir_checksum TEXT, father_dir_id INTEGER, dir_initial_index_complete TEXT, dir_last_index_date TEXT, dir_length_in_bytes INTEGER, dir_file_count INTEGER, dir_folder_count INTEGER);" & _
+            "CREATE INDEX IF NOT EXISTS idx_dir_path ON directory (dir_path);" & _
+            "CREATE INDEX IF NOT EXISTS idx_dir_father ON directory (father_dir_id);" & _
+            "CREATE TABLE IF NOT EXISTS file (fil_id INTEGER PRIMARY KEY AUTOINCREMENT, fil_name TEXT, fil_sizeinbytes INTEGER, dir_id INTEGER, fil_last_modify_date TEXT, fil_last_modify_date_trunc TEXT, fil_extension TEXT);" & _
+            "CREATE INDEX IF NOT EXISTS idx_file_dir ON file (dir_id);"
+        cmd.ExecuteNonQuery()
+        cmd.Dispose()
+        conn.Close()
     End Sub
 
     'Form overrides dispose to clean up the component list.
