@@ -290,6 +290,7 @@ Partial Public Class Form1
             saveConfig()
             'the index thread stops at its next check
             programIsClosing = True
+            NotifyIcon1.Visible = False
             siMutex.ReleaseMutex()
         End If
         siMutex.Close()
