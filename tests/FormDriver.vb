@@ -9,8 +9,7 @@ Public Module FormDriver
         If configHome Is Nothing Then configHome = NewFolder()
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", configHome)
         'the default config stands beside the program, here the test host
-        Dim defaultConfig As String = Path.Combine(Application.StartupPath, "PCSearch.cfg")
-        If Not File.Exists(defaultConfig) Then File.Copy(Path.Combine(Path.GetDirectoryName(New Uri(GetType(Form1).Assembly.CodeBase).LocalPath), "PCSearch.cfg"), defaultConfig)
+        File.Copy(Path.Combine(Path.GetDirectoryName(New Uri(GetType(Form1).Assembly.CodeBase).LocalPath), "PCSearch.cfg"), Path.Combine(Application.StartupPath, "PCSearch.cfg"), True)
         Dim form As New Form1()
         form.Show()
         Application.DoEvents()
@@ -21,10 +20,6 @@ Public Module FormDriver
         Dim folder As String = Path.Combine(Path.GetTempPath(), "pcsearch-test-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(folder)
         Return folder
-    End Function
-
-    Public Function ConfigFolder(ByVal form As Form1) As String
-        Return form.configFilePath
     End Function
 
     'runs an action; each message box it opens is answered as given, and its text returned

@@ -71,6 +71,20 @@ Public Class IndexTests
         Return rows
     End Function
 
+    'indexes a drive made of the folder, runs the check, then ends the program and unmounts the drive
+    Private Sub WithIndexedDrive(ByVal folder As String, ByVal check As Action(Of Form1, String), Optional ByVal configHome As String = Nothing)
+        Dim drive As String = MountDrive(folder)
+        Dim form As Form1 = OpenForm(configHome)
+        Try
+            IndexDrive(form, drive)
+            check(form, drive)
+        Finally
+            If Not form.IsDisposed Then form.MenuSysTrayClose.PerformClick()
+            WaitForIndexing(form)
+            UnmountDrive(drive)
+        End Try
+    End Sub
+
     Private Sub TickIndexTimer(ByVal form As Form1)
         GetType(Timer).GetMethod("OnTick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form.TimerIndex, {EventArgs.Empty})
         WaitForIndexing(form)
@@ -78,129 +92,99 @@ Public Class IndexTests
 
     <Fact>
     Public Sub AFirstIndexFillsTheTablesWithEachFoldersTotals()
-        Dim drive As String = MountDrive(MakeDriveFolder())
-        Dim form As Form1 = OpenForm()
-        Try
-            IndexDrive(form, drive)
-            Dim rows As Dictionary(Of String, String) = DirectoryRows(form, drive)
-            Assert.Equal("Y 3018 4 3 r.txt:4", rows(""))
-            Assert.Equal("Y 14 2 1 d.txt:8", rows("/docs"))
-            Assert.Equal("Y 6 1 0 e.txt:6", rows("/docs/deep"))
-            Assert.Equal("Y 3000 1 0 p.bin:3000", rows("/pics"))
-            Assert.Equal(4, rows.Count)
-            Assert.True(form.CheckedListBoxDrives.GetItemChecked(DriveItem(form, drive)))
-            Assert.Contains("Last Indexed: ", form.CheckedListBoxDrives.Items(DriveItem(form, drive)).ToString)
-            Assert.Equal("Indexing (ON)", form.TabPage3.Text)
+        WithIndexedDrive(MakeDriveFolder(),
+            Sub(form, drive)
+                Dim rows As Dictionary(Of String, String) = DirectoryRows(form, drive)
+                Assert.Equal("Y 3018 4 3 r.txt:4", rows(""))
+                Assert.Equal("Y 14 2 1 d.txt:8", rows("/docs"))
+                Assert.Equal("Y 6 1 0 e.txt:6", rows("/docs/deep"))
+                Assert.Equal("Y 3000 1 0 p.bin:3000", rows("/pics"))
+                Assert.Equal(4, rows.Count)
+                Assert.True(form.CheckedListBoxDrives.GetItemChecked(DriveItem(form, drive)))
+                Assert.Contains("Last Indexed: ", form.CheckedListBoxDrives.Items(DriveItem(form, drive)).ToString)
+                Assert.Equal("Indexing (ON)", form.TabPage3.Text)
 
-            form.CheckBoxIndexingShowDetails.Checked = True
-            Assert.True(form.LabelIndexProgress.Visible)
-        Finally
-            form.MenuSysTrayClose.PerformClick()
-            WaitForIndexing(form)
-            UnmountDrive(drive)
-        End Try
+                form.CheckBoxIndexingShowDetails.Checked = True
+                Assert.True(form.LabelIndexProgress.Visible)
+            End Sub)
     End Sub
 
     <Fact>
     Public Sub AnIncrementalCyclePicksUpAnAddedFileAndDropsARemovedFolder()
         Dim folder As String = MakeDriveFolder()
-        Dim drive As String = MountDrive(folder)
-        Dim form As Form1 = OpenForm()
-        Try
-            IndexDrive(form, drive)
-            File.WriteAllText(Path.Combine(folder, "new.txt"), "12345")
-            Directory.Delete(Path.Combine(folder, "pics"), True)
+        WithIndexedDrive(folder,
+            Sub(form, drive)
+                File.WriteAllText(Path.Combine(folder, "new.txt"), "12345")
+                Directory.Delete(Path.Combine(folder, "pics"), True)
 
-            'within indexFolderTTL of the last index a cycle leaves the index as it is
-            TickIndexTimer(form)
-            Assert.Equal("Y 3018 4 3 r.txt:4", DirectoryRows(form, drive)(""))
+                'within indexFolderTTL of the last index a cycle leaves the index as it is
+                TickIndexTimer(form)
+                Assert.Equal("Y 3018 4 3 r.txt:4", DirectoryRows(form, drive)(""))
 
-            Using conn As New SQLiteConnection(form.indexDbDataSource)
-                conn.Open()
-                Dim cmd As SQLiteCommand = conn.CreateCommand()
-                cmd.CommandText = "UPDATE directory SET dir_last_index_date = @old"
-                cmd.Parameters.AddWithValue("@old", "2000-01-01 00:00:00")
-                cmd.ExecuteNonQuery()
-            End Using
-            TickIndexTimer(form)
-            Dim rows As Dictionary(Of String, String) = DirectoryRows(form, drive)
-            Assert.Equal("Y 23 4 2 new.txt:5,r.txt:4", rows(""))
-            Assert.False(rows.ContainsKey("/pics"))
-            Assert.Equal("Y 6 1 0 e.txt:6", rows("/docs/deep"))
-        Finally
-            form.MenuSysTrayClose.PerformClick()
-            WaitForIndexing(form)
-            UnmountDrive(drive)
-        End Try
+                Using conn As New SQLiteConnection(form.indexDbDataSource)
+                    conn.Open()
+                    Dim cmd As SQLiteCommand = conn.CreateCommand()
+                    cmd.CommandText = "UPDATE directory SET dir_last_index_date = @old"
+                    cmd.Parameters.AddWithValue("@old", "2000-01-01 00:00:00")
+                    cmd.ExecuteNonQuery()
+                End Using
+                TickIndexTimer(form)
+                Dim rows As Dictionary(Of String, String) = DirectoryRows(form, drive)
+                Assert.Equal("Y 23 4 2 new.txt:5,r.txt:4", rows(""))
+                Assert.False(rows.ContainsKey("/pics"))
+                Assert.Equal("Y 6 1 0 e.txt:6", rows("/docs/deep"))
+            End Sub)
     End Sub
 
     <Fact>
     Public Sub TurningIndexingOffStopsTheCycle()
-        Dim drive As String = MountDrive(MakeDriveFolder())
-        Dim form As Form1 = OpenForm()
-        Try
-            IndexDrive(form, drive)
-            form.CheckBoxIndexing.Checked = False
-            Assert.False(form.TimerIndex.Enabled)
-            Assert.True(form.stopIndexingFlag)
-            Assert.True(form.CheckedListBoxDrives.Enabled)
-            Assert.Equal("Indexing (OFF)", form.TabPage3.Text)
-            Assert.Contains("[Indexing Enabled]" & Environment.NewLine & "N", File.ReadAllText(form.configFilePath & "PCSearchIndex.cfg"))
-        Finally
-            form.MenuSysTrayClose.PerformClick()
-            WaitForIndexing(form)
-            UnmountDrive(drive)
-        End Try
+        WithIndexedDrive(MakeDriveFolder(),
+            Sub(form, drive)
+                form.CheckBoxIndexing.Checked = False
+                Assert.False(form.TimerIndex.Enabled)
+                Assert.True(form.stopIndexingFlag)
+                Assert.True(form.CheckedListBoxDrives.Enabled)
+                Assert.Equal("Indexing (OFF)", form.TabPage3.Text)
+                Assert.Contains("[Indexing Enabled]" & Environment.NewLine & "N", File.ReadAllText(form.configFilePath & "PCSearchIndex.cfg"))
+            End Sub)
     End Sub
 
     <Fact>
     Public Sub KeepIndexingWritesAndRemovesTheStartupShortcut()
         Dim configHome As String = NewFolder()
         Dim shortcut As String = Path.Combine(configHome, "Startup", "PCSearch.lnk")
-        Dim drive As String = MountDrive(MakeDriveFolder())
-        Dim form As Form1 = OpenForm(configHome)
-        Try
-            IndexDrive(form, drive)
-            form.CheckBoxKeepIndexing.Checked = True
-            Assert.Equal(Application.ExecutablePath & " -minimized", File.ReadAllText(shortcut).Trim)
-            Assert.Contains("[Keep Indexing Running]" & Environment.NewLine & "Y", File.ReadAllText(form.configFilePath & "PCSearchIndex.cfg"))
-            form.CheckBoxKeepIndexing.Checked = False
-            Assert.False(File.Exists(shortcut))
-        Finally
-            form.MenuSysTrayClose.PerformClick()
-            WaitForIndexing(form)
-            UnmountDrive(drive)
-        End Try
+        WithIndexedDrive(MakeDriveFolder(),
+            Sub(form, drive)
+                form.CheckBoxKeepIndexing.Checked = True
+                Assert.Equal(Application.ExecutablePath & " -minimized", File.ReadAllText(shortcut).Trim)
+                Assert.Contains("[Keep Indexing Running]" & Environment.NewLine & "Y", File.ReadAllText(form.configFilePath & "PCSearchIndex.cfg"))
+                form.CheckBoxKeepIndexing.Checked = False
+                Assert.False(File.Exists(shortcut))
+            End Sub, configHome)
     End Sub
 
     <Fact>
     Public Sub ClosingWhileKeepIndexingHidesToTheTrayUntilCloseIndexer()
-        Dim drive As String = MountDrive(MakeDriveFolder())
-        Dim form As Form1 = OpenForm()
-        Try
-            IndexDrive(form, drive)
-            form.CheckBoxKeepIndexing.Checked = True
-            form.Close()
-            Assert.False(form.IsDisposed)
-            Assert.False(form.Visible)
-            Assert.False(form.programIsClosing)
+        WithIndexedDrive(MakeDriveFolder(),
+            Sub(form, drive)
+                form.CheckBoxKeepIndexing.Checked = True
+                form.Close()
+                Assert.False(form.IsDisposed)
+                Assert.False(form.Visible)
+                Assert.False(form.programIsClosing)
 
-            form.MenuSysTrayOpen.PerformClick()
-            Assert.True(form.Visible)
-            form.MenuSysTrayPause.PerformClick()
-            Assert.False(form.CheckBoxIndexing.Checked)
-            Assert.Equal("Turn Indexing ON", form.MenuSysTrayPause.Text)
-            Assert.Empty(AnswerMessageBoxes(Sub() form.MenuSysTrayPause.PerformClick()))
-            Assert.True(form.CheckBoxIndexing.Checked)
-            WaitForIndexing(form)
+                form.MenuSysTrayOpen.PerformClick()
+                Assert.True(form.Visible)
+                form.MenuSysTrayPause.PerformClick()
+                Assert.False(form.CheckBoxIndexing.Checked)
+                Assert.Equal("Turn Indexing ON", form.MenuSysTrayPause.Text)
+                Assert.Empty(AnswerMessageBoxes(Sub() form.MenuSysTrayPause.PerformClick()))
+                Assert.True(form.CheckBoxIndexing.Checked)
+                WaitForIndexing(form)
 
-            form.MenuSysTrayClose.PerformClick()
-            Assert.True(form.IsDisposed)
-            Assert.True(form.programIsClosing)
-        Finally
-            If Not form.IsDisposed Then form.MenuSysTrayClose.PerformClick()
-            WaitForIndexing(form)
-            UnmountDrive(drive)
-        End Try
+                form.MenuSysTrayClose.PerformClick()
+                Assert.True(form.IsDisposed)
+                Assert.True(form.programIsClosing)
+            End Sub)
     End Sub
 End Class
