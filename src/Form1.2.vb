@@ -201,6 +201,12 @@ Partial Public Class Form1
             'change to config directory
             ChDir(configFilePath)
 
+            'the config's lists replace those shown, so a reload (Restore defaults) adds no stale entries
+            Me.ComboBoxFolder.Items.Clear()
+            Me.ComboBoxFilename.Items.Clear()
+            Me.ComboBoxText.Items.Clear()
+            Me.ListBoxFileExtensions.Items.Clear()
+
             'add text to the combo boxes from last run
             configPropertyArray = getMultipleConfigProperties("[last folders]", "[/last folders]", configFilename)
             For Each folder As String In configPropertyArray

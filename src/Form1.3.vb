@@ -18,11 +18,6 @@ Partial Public Class Form1
                 ' deleted first. File.Delete does not fail when the file is missing.
                 File.Delete(userConfigFileName)
                 File.Copy(configFilename, userConfigFileName)
-                'the defaults replace the lists instead of adding to them
-                Me.ComboBoxFolder.Items.Clear()
-                Me.ComboBoxFilename.Items.Clear()
-                Me.ComboBoxText.Items.Clear()
-                Me.ListBoxFileExtensions.Items.Clear()
                 LoadConfig()
                 MsgBox("Default settings loaded")
             Catch ex As Exception
