@@ -252,8 +252,9 @@ Partial Public Class Form1
     End Sub
 
     Private Sub TimerLoadDrives_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerLoadDrives.Tick
-        'a drive whose first index has finished then reads "Last Indexed" and its next cycle is incremental
-        If CheckBoxIndexing.Checked Then loadDrives()
+        'a drive whose first index has finished then reads "Last Indexed" and its next cycle is incremental;
+        'the list is reloaded only between cycles, as goIndex copies it when a cycle starts
+        If CheckBoxIndexing.Checked And Not (indexingThread1 IsNot Nothing AndAlso indexingThread1.IsAlive) Then loadDrives()
     End Sub
 
     Private Sub CheckBoxIndexingShowDetails_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxIndexingShowDetails.CheckedChanged

@@ -85,8 +85,12 @@ Public Class IndexTests
         End Try
     End Sub
 
+    Private Sub Tick(ByVal timer As Timer)
+        GetType(Timer).GetMethod("OnTick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(timer, {EventArgs.Empty})
+    End Sub
+
     Private Sub TickIndexTimer(ByVal form As Form1)
-        GetType(Timer).GetMethod("OnTick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form.TimerIndex, {EventArgs.Empty})
+        Tick(form.TimerIndex)
         WaitForIndexing(form)
     End Sub
 
@@ -133,6 +137,22 @@ Public Class IndexTests
                 Assert.Equal("Y 23 4 2 new.txt:5,r.txt:4", rows(""))
                 Assert.False(rows.ContainsKey("/pics"))
                 Assert.Equal("Y 6 1 0 e.txt:6", rows("/docs/deep"))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TheDriveListIsReloadedOnlyBetweenCycles()
+        WithIndexedDrive(MakeDriveFolder(),
+            Sub(form, drive)
+                Dim item As Object = form.CheckedListBoxDrives.Items(DriveItem(form, drive))
+                'the cycle cannot end before the window's thread, held here, takes its status text
+                Tick(form.TimerIndex)
+                Assert.True(form.indexingThread1.IsAlive)
+                Tick(form.TimerLoadDrives)
+                Assert.Same(item, form.CheckedListBoxDrives.Items(DriveItem(form, drive)))
+                WaitForIndexing(form)
+                Tick(form.TimerLoadDrives)
+                Assert.NotSame(item, form.CheckedListBoxDrives.Items(DriveItem(form, drive)))
             End Sub)
     End Sub
 
