@@ -181,6 +181,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub ContextMenuOpenFile(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemOpenFile.Click
+        If Me.ListViewResults.SelectedItems.Count = 0 Then Exit Sub
         Dim itemSelected As System.Windows.Forms.ListViewItem = Me.ListViewResults.SelectedItems(0)
         Dim myFile As String = Path.Combine(itemSelected.SubItems(1).Text, itemSelected.Text)
         Try
@@ -307,8 +308,9 @@ Partial Public Class Form1
         configPropertyArray(0) = "++dummy++"
         'don't use Application.StartupPath since it can change when using the set current folder dialog
         Dim myConfigFilename As String = configFilename
+        Dim fs As FileStream = Nothing
         Try
-            Dim fs As FileStream = New FileStream(myConfigFilename, FileMode.Open, FileAccess.Read)
+            fs = New FileStream(myConfigFilename, FileMode.Open, FileAccess.Read)
             Dim sr As StreamReader = New StreamReader(fs)
             startTag = startTag.ToLower
             endTag = endTag.ToLower
@@ -339,6 +341,8 @@ Partial Public Class Form1
             fs.Close()
 
         Catch ex As Exception
+            'a read that fails part way still releases the file
+            If fs IsNot Nothing Then fs.Close()
             showError("Error when trying to read the configuration file: " & vbCr & vbCr & ex.Message)
         End Try
         'return array
@@ -350,8 +354,9 @@ Partial Public Class Form1
         Dim returnValue As String = "++dummy++"
         'don't use Application.StartupPath since it can change when using the set current folder dialog
         Dim myConfigFilename As String = configFilename
+        Dim fs As FileStream = Nothing
         Try
-            Dim fs As FileStream = New FileStream(myConfigFilename, FileMode.Open, FileAccess.Read)
+            fs = New FileStream(myConfigFilename, FileMode.Open, FileAccess.Read)
             Dim sr As StreamReader = New StreamReader(fs)
             sr.BaseStream.Seek(0, SeekOrigin.Begin)
             Dim lineRead As String
@@ -380,6 +385,8 @@ Partial Public Class Form1
             fs.Close()
 
         Catch ex As Exception
+            'a read that fails part way still releases the file
+            If fs IsNot Nothing Then fs.Close()
             showError("Error when trying to read the configuration file: " & vbCr & vbCr & ex.Message)
         End Try
         'return value
@@ -609,6 +616,9 @@ Partial Public Class Form1
         ' The rejected character is taken to be the one just before the caret. For example, "12a"
         ' with the caret at 3 becomes "12" with the caret at 2.
         Dim curIndex As Integer = myTextBox.SelectionStart
+        ' Setting Text below re-fires this check with the caret at 0; the rejected character is
+        ' then taken to be the last one, so "12ab" becomes "12a" and then "12".
+        If curIndex < 1 Then curIndex = textContent.Length
         If Not rxFieldType.IsMatch(textContent) Then
             If textContent.Length > 1 Then
                 myTextBox.Text = textContent.Substring(0, curIndex - 1) & textContent.Substring(curIndex)
@@ -844,6 +854,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub ContextMenuOpenFolder(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemOpenFolder.Click
+        If Me.ListViewResults.SelectedItems.Count = 0 Then Exit Sub
         Dim itemSelected As System.Windows.Forms.ListViewItem = Me.ListViewResults.SelectedItems(0)
         ' Column 1 holds the folder and column 0 the file name.
         Dim myPath As String = itemSelected.SubItems(1).Text
@@ -856,6 +867,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub ContextMenuCopyPath(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemCopyPath.Click
+        If Me.ListViewResults.SelectedItems.Count = 0 Then Exit Sub
         Dim itemSelected As System.Windows.Forms.ListViewItem = Me.ListViewResults.SelectedItems(0)
         Dim myPath As String = itemSelected.SubItems(1).Text
         Try
@@ -883,6 +895,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub ContextMenuShowProperties(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemProperties.Click
+        If Me.ListViewResults.SelectedItems.Count = 0 Then Exit Sub
         Dim itemSelected As System.Windows.Forms.ListViewItem = Me.ListViewResults.SelectedItems(0)
         Dim myPath As String = itemSelected.SubItems(1).Text
         Dim myFilename As String = ListViewResults.SelectedItems(0).Text
@@ -906,9 +919,9 @@ Partial Public Class Form1
 
     'findInList: select the first result whose file name contains the entered text
     Private Sub findInList(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ToolStripTextBoxFind.KeyDown
-        'trim the text
-        Me.ToolStripTextBoxFind.Text = Me.ToolStripTextBoxFind.Text.Trim
         If e.KeyCode = Keys.Enter Then
+            'trim the text
+            Me.ToolStripTextBoxFind.Text = Me.ToolStripTextBoxFind.Text.Trim
             If Me.ToolStripTextBoxFind.Text <> "" Then
                 Dim currentResultFileName As String
                 For Each item As System.Windows.Forms.ListViewItem In Me.ListViewResults.Items

@@ -634,6 +634,7 @@ Partial Public Class Form1
         readCheckFile = cmdGlobal.ExecuteReader
         readCheckFile.Read()
         newId = CLng(readCheckFile.Item("last_id"))
+        readCheckFile.Close()
 
         Return newId
 
@@ -647,12 +648,12 @@ Partial Public Class Form1
         Dim fileName As String
         Dim fileInfo As FileInfo
 
-        Try
-            cmdGlobal = connGlobal.CreateCommand()
+        cmdGlobal = connGlobal.CreateCommand()
 
-            ' A caught exception on any file ends the loop, so the remaining files of that folder
-            ' are not inserted in this pass.
-            For Each filePath As String In files
+        ' A file that cannot be read (deleted since the folder was listed, say) is skipped, and
+        ' the remaining files of that folder are still inserted.
+        For Each filePath As String In files
+            Try
                 fileInfo = New FileInfo(filePath)
                 fileSizeInBytes = fileInfo.Length
                 fileName = fileInfo.Name
@@ -677,17 +678,16 @@ Partial Public Class Form1
                 cmdGlobal.Parameters.Clear()
 
                 dbModificationsCount += 1
-            Next
+            Catch ex As IO.FileNotFoundException
 
-        Catch ex As IO.FileNotFoundException
+            Catch ex As IO.DirectoryNotFoundException
 
-        Catch ex As IO.DirectoryNotFoundException
+            Catch ex As ArgumentException
 
-        Catch ex As ArgumentException
+            Catch ex As IO.PathTooLongException
 
-        Catch ex As IO.PathTooLongException
-
-        End Try
+            End Try
+        Next
 
     End Sub
 
@@ -709,10 +709,9 @@ Partial Public Class Form1
             fileListConcat = fileListConcat & "|" & filePath
         Next
 
-        ' Only the lengths of the two joined name lists feed the hash. With subfolders "c:\a" and
-        ' "c:\bb" and no files, the input is "11" & "0" = "110". Any change that keeps both
-        ' lengths the same gives the same checksum.
-        checksumInput = CStr(dirListConcat.Length) & CStr(fileListConcat.Length)
+        ' The two joined name lists feed the hash, so any folder or file added, removed or renamed
+        ' changes the checksum.
+        checksumInput = dirListConcat & fileListConcat
         checksum32 = generateMD5(checksumInput)
 
         Return checksum32

@@ -120,6 +120,8 @@ Public Class IndexTests
             Sub(form, drive)
                 File.WriteAllText(Path.Combine(folder, "new.txt"), "12345")
                 Directory.Delete(Path.Combine(folder, "pics"), True)
+                'a rename that keeps the name's length
+                File.Move(Path.Combine(folder, "docs", "d.txt"), Path.Combine(folder, "docs", "f.txt"))
 
                 'within indexFolderTTL of the last index a cycle leaves the index as it is
                 TickIndexTimer(form)
@@ -132,11 +134,21 @@ Public Class IndexTests
                     cmd.Parameters.AddWithValue("@old", "2000-01-01 00:00:00")
                     cmd.ExecuteNonQuery()
                 End Using
+                'a new folder loses its first file after it was listed and before its files are stored
+                Dim more As String = Path.Combine(folder, "more")
+                Directory.CreateDirectory(more)
+                For Each name As String In {"m1.txt", "m2.txt", "m3.txt"}
+                    File.WriteAllText(Path.Combine(more, name), "m")
+                Next
+                form.CheckBoxIndexingShowDetails.Checked = True
+                AddHandler form.LabelIndexProgress.TextChanged, Sub() If form.LabelIndexProgress.Text.EndsWith("/more") AndAlso Directory.GetFiles(more).Length = 3 Then File.Delete(Directory.GetFiles(more)(0))
                 TickIndexTimer(form)
                 Dim rows As Dictionary(Of String, String) = DirectoryRows(form, drive)
-                Assert.Equal("Y 23 4 2 new.txt:5,r.txt:4", rows(""))
+                Assert.Equal("Y 25 6 3 new.txt:5,r.txt:4", rows(""))
                 Assert.False(rows.ContainsKey("/pics"))
+                Assert.Equal("Y 14 2 1 f.txt:8", rows("/docs"))
                 Assert.Equal("Y 6 1 0 e.txt:6", rows("/docs/deep"))
+                Assert.Equal("Y 2 2 0 " & String.Join(",", Directory.GetFiles(more).Select(Function(f) Path.GetFileName(f) & ":1").OrderBy(Function(f) f)), rows("/more"))
             End Sub)
     End Sub
 

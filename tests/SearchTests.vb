@@ -197,6 +197,12 @@ Public Class SearchTests
             form.ToolStripTextBoxFind.Text = "b.t"
             GetType(ToolStripTextBox).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form.ToolStripTextBoxFind, {New KeyEventArgs(Keys.Enter)})
             Assert.Equal("B.TXT", form.ListViewResults.SelectedItems(0).Text)
+
+            'with no result selected the menu's actions do nothing
+            form.ListViewResults.SelectedItems.Clear()
+            For Each menuItem As ToolStripItem In {form.ToolStripMenuItemOpenFile, form.ToolStripMenuItemOpenFolder, form.ToolStripMenuItemCopyPath, form.ToolStripMenuItemProperties}
+                Assert.Empty(AnswerMessageBoxes(Sub() menuItem.PerformClick()))
+            Next
         Finally
             Environment.SetEnvironmentVariable("PATH", oldPath)
             form.Close()

@@ -98,9 +98,12 @@ Public Class SettingsTests
                 Assert.Equal("1", numberBox.Text)
                 numberBox.SelectedText = "2"
                 Assert.Equal("12", numberBox.Text)
+                'a paste of several other characters leaves the digits
+                numberBox.SelectedText = "ab"
+                Assert.Equal("12", numberBox.Text)
             Next
         Finally
-            form.Close()
+            AnswerMessageBoxes(Sub() form.Close())
         End Try
     End Sub
 
