@@ -6,7 +6,7 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        Dim configFilename As String = Application.StartupPath & "\" & Me.configFilename
+        Dim defaultConfigFilename As String = Application.StartupPath & "\" & Me.configFilename
         Dim userConfigFileName As String
         userConfigFileName = configFilePath & Me.configFilename
 
@@ -17,7 +17,7 @@ Partial Public Class Form1
                 ' File.Copy without overwrite fails if the target exists, so the user file is
                 ' deleted first. File.Delete does not fail when the file is missing.
                 File.Delete(userConfigFileName)
-                File.Copy(configFilename, userConfigFileName)
+                File.Copy(defaultConfigFilename, userConfigFileName)
                 LoadConfig()
                 MsgBox("Default settings loaded")
             Catch ex As Exception
@@ -144,20 +144,20 @@ Partial Public Class Form1
         ChDir(configFilePath)
 
         Dim fs As FileStream
-        Dim fileModified As StreamWriter
+        Dim sw As StreamWriter
         Try
             fs = New FileStream(indexConfigfilename, FileMode.Create, FileAccess.Write)
-            fileModified = New StreamWriter(fs)
+            sw = New StreamWriter(fs)
 
-            fileModified.WriteLine("[Indexing Enabled]")
+            sw.WriteLine("[Indexing Enabled]")
             If CheckBoxIndexing.Checked Then
-                fileModified.WriteLine("Y")
+                sw.WriteLine("Y")
             Else
-                fileModified.WriteLine("N")
+                sw.WriteLine("N")
             End If
-            fileModified.WriteLine("")
+            sw.WriteLine("")
 
-            fileModified.WriteLine("[Index Drives]")
+            sw.WriteLine("[Index Drives]")
             Dim driveItem As String
             Dim driveLetter As String
 
@@ -165,18 +165,18 @@ Partial Public Class Form1
                 ' Same parsing as in goIndex: the text before " - " is the drive root, and Trim
                 ' drops the trailing space that InStr's 1-based position keeps.
                 driveLetter = driveItem.Substring(0, InStr(driveItem, " - "))
-                fileModified.WriteLine(driveLetter.Trim)
+                sw.WriteLine(driveLetter.Trim)
             Next
-            fileModified.WriteLine("[/Index Drives]")
-            fileModified.WriteLine("")
+            sw.WriteLine("[/Index Drives]")
+            sw.WriteLine("")
 
-            fileModified.WriteLine("[Keep Indexing Running]")
+            sw.WriteLine("[Keep Indexing Running]")
             If CheckBoxKeepIndexing.Checked Then
-                fileModified.WriteLine("Y")
+                sw.WriteLine("Y")
             Else
-                fileModified.WriteLine("N")
+                sw.WriteLine("N")
             End If
-            fileModified.WriteLine("")
+            sw.WriteLine("")
 
         Catch ex As Exception
             showError("Error when trying to write the index configuration file: " & ControlChars.Cr & ControlChars.Cr & ex.Message)
@@ -185,7 +185,7 @@ Partial Public Class Form1
         ' Closing is attempted even after a write error. If the stream was never opened, the
         ' resulting exception is ignored.
         Try
-            fileModified.Close()
+            sw.Close()
             fs.Close()
         Catch ex As Exception
 
@@ -472,7 +472,7 @@ Partial Public Class Form1
 
         Dim lastDirInfo() As Long = {0, 0, 0}
         Dim dirInfo() As Long = {0, 0, 0}
-        Dim tmpCurrentTime As System.TimeSpan
+        Dim timeSinceLastIndex As System.TimeSpan
 
         Try
             If stopIndexingFlag Then
@@ -518,12 +518,12 @@ Partial Public Class Form1
                 Else
                     lastDirId = dirInfoDb.dirId
 
-                    tmpCurrentTime = Now.Subtract(dirInfoDb.dirLastIndexDate)
+                    timeSinceLastIndex = Now.Subtract(dirInfoDb.dirLastIndexDate)
 
                     ' A folder checked fewer than indexFolderTTL minutes ago is skipped along with
                     ' its whole subtree. With a TTL of 60, a folder indexed 45 minutes ago is left
                     ' as is.
-                    If tmpCurrentTime.TotalMinutes < indexFolderTTL Then
+                    If timeSinceLastIndex.TotalMinutes < indexFolderTTL Then
                         Exit Sub
                     End If
 
@@ -630,11 +630,11 @@ Partial Public Class Form1
         ' the INSERT.
         cmdGlobal.CommandText = "SELECT last_insert_rowid() AS last_id"
         cmdGlobal.CommandType = CommandType.Text
-        Dim readCheckFile As SQLiteDataReader
-        readCheckFile = cmdGlobal.ExecuteReader
-        readCheckFile.Read()
-        newId = CLng(readCheckFile.Item("last_id"))
-        readCheckFile.Close()
+        Dim readLastId As SQLiteDataReader
+        readLastId = cmdGlobal.ExecuteReader
+        readLastId.Read()
+        newId = CLng(readLastId.Item("last_id"))
+        readLastId.Close()
 
         Return newId
 
