@@ -92,7 +92,7 @@ Partial Public Class Form1
                     If dirInfo.dirId = -1 Then
                         lastIndexStrDrive = "Drive Not Indexed"
                     ElseIf Not IsNothing(dirInfo.dirInitialIndexComplete) And dirInfo.dirInitialIndexComplete.Equals("Y") Then
-                        lastIndexStrDrive = "Last Indexed: " & CStr(dirInfo.dirLastIndexDate.ToString("yyyy/MMM/dd HH:mm:ss"))
+                        lastIndexStrDrive = "Last Indexed: " & dirInfo.dirLastIndexDate.ToString("yyyy/MMM/dd HH:mm:ss")
                     Else
                         lastIndexStrDrive = "Drive Not Indexed"
                     End If
@@ -505,14 +505,14 @@ Partial Public Class Form1
             Dim lastDirId As Long
 
             If isInitialIndex Then
-                Dim dirId As Long = createDirectory(path, "", CStr(fatherId))
+                Dim dirId As Long = createDirectory(path, "", fatherId)
                 insertFiles(dirId, path, fileList)
                 lastDirId = dirId
             Else
                 Dim dirInfoDb As DirectoryIndex = getDirectoryIndexByPath(path, connGlobal, cmdGlobal)
 
                 If dirInfoDb.dirId = -1 Then
-                    Dim dirId As Long = createDirectory(path, "", CStr(fatherId))
+                    Dim dirId As Long = createDirectory(path, "", fatherId)
                     insertFiles(dirId, path, fileList)
                     lastDirId = dirId
                 Else
@@ -609,7 +609,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Function createDirectory(ByVal path As String, ByVal dirChecksum As String, ByVal fatherId As String) As Long
+    Private Function createDirectory(ByVal path As String, ByVal dirChecksum As String, ByVal fatherId As Long) As Long
         path = path.ToLower
         Dim newId As Long
 
@@ -691,13 +691,11 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Function generateDirChecksum(ByVal path As String)
+    Private Function generateDirChecksum(ByVal path As String) As String
         Dim dirList As String()
         Dim fileList As String()
         Dim dirListConcat As String = ""
         Dim fileListConcat As String = ""
-        Dim checksumInput As String = ""
-        Dim checksum32 As String = ""
 
         dirList = Directory.GetDirectories(path)
         For Each directoryPath As String In dirList
@@ -711,10 +709,7 @@ Partial Public Class Form1
 
         ' The two joined name lists feed the hash, so any folder or file added, removed or renamed
         ' changes the checksum.
-        checksumInput = dirListConcat & fileListConcat
-        checksum32 = generateMD5(checksumInput)
-
-        Return checksum32
+        Return generateMD5(dirListConcat & fileListConcat)
 
     End Function
 

@@ -307,10 +307,9 @@ Partial Public Class Form1
         Dim configPropertyArray(0) As String
         configPropertyArray(0) = "++dummy++"
         'don't use Application.StartupPath since it can change when using the set current folder dialog
-        Dim myConfigFilename As String = configFilename
         Dim fs As FileStream = Nothing
         Try
-            fs = New FileStream(myConfigFilename, FileMode.Open, FileAccess.Read)
+            fs = New FileStream(configFilename, FileMode.Open, FileAccess.Read)
             Dim sr As StreamReader = New StreamReader(fs)
             startTag = startTag.ToLower
             endTag = endTag.ToLower
@@ -353,10 +352,9 @@ Partial Public Class Form1
     Private Function getSingleConfigProperty(ByVal startTag As String, ByVal configFilename As String) As String
         Dim returnValue As String = "++dummy++"
         'don't use Application.StartupPath since it can change when using the set current folder dialog
-        Dim myConfigFilename As String = configFilename
         Dim fs As FileStream = Nothing
         Try
-            fs = New FileStream(myConfigFilename, FileMode.Open, FileAccess.Read)
+            fs = New FileStream(configFilename, FileMode.Open, FileAccess.Read)
             Dim sr As StreamReader = New StreamReader(fs)
             sr.BaseStream.Seek(0, SeekOrigin.Begin)
             Dim lineRead As String
@@ -720,8 +718,6 @@ Partial Public Class Form1
     'test if file is avalid search result according to the additional criteria
     Public Function isValidForAdditionalCriteria(ByVal theFile As FileInfo) As Boolean
         '[Date Modified]
-        Dim dateTimePickerDateModifiedFromValue As Date
-        Dim dateTimePickerDateModifiedToValue As Date
         Dim dateTimeNow As Date = Date.Now
         Dim dateTimeFileModified As Date = theFile.LastWriteTime
         ' "This week" means the last 7 days counted from midnight today, not a calendar week. For
@@ -734,9 +730,6 @@ Partial Public Class Form1
         '[Filesize]
         Dim fileSizeEnteredMultipliedKB As Long
         Dim fileSizeActualInKB As Long
-
-        'if no criteria are selected, the file complies with the criteria, therefore the value is "True"
-        Dim returnValue As Boolean = True
 
         'test file against each enabled criteria
         'test if file matches each criteria (if the file fails for the FIRST criteria that is triggered, it cannot match all of them)
@@ -776,11 +769,9 @@ Partial Public Class Form1
                 'Specific date range
                 '[DateTimePickerDateModifiedFrom]
                 '[DateTimePickerDateModifiedTo]
-                dateTimePickerDateModifiedFromValue = Me.DateTimePickerDateModifiedFrom.Value
-                dateTimePickerDateModifiedToValue = Me.DateTimePickerDateModifiedTo.Value
                 ' Both ends are inclusive, and only the date part is compared, so times of day are
                 ' ignored. If From is later than To, no file passes.
-                If dateTimeFileModified.Date < dateTimePickerDateModifiedFromValue.Date Or dateTimeFileModified.Date > dateTimePickerDateModifiedToValue.Date Then
+                If dateTimeFileModified.Date < Me.DateTimePickerDateModifiedFrom.Value.Date Or dateTimeFileModified.Date > Me.DateTimePickerDateModifiedTo.Value.Date Then
                     'file does not comply to criteria
                     Return False
                 End If
@@ -816,7 +807,6 @@ Partial Public Class Form1
                 'Specific file size
                 'convert the filesize to kb since this is the value that can be user set
                 fileSizeActualInKB = theFile.Length / 1024
-                fileSizeEnteredMultipliedKB = Convert.ToInt64(Me.NumericUpDownFilesizeEnter.Value)
                 If Me.ComboBoxFilesizeEnterSize.SelectedIndex = 0 Then
                     'kb
                     fileSizeEnteredMultipliedKB = Convert.ToInt64(Me.NumericUpDownFilesizeEnter.Value)
@@ -841,7 +831,8 @@ Partial Public Class Form1
             End If
         End If
 
-        Return returnValue
+        'no enabled criterion rejected the file (or none is enabled), so it complies
+        Return True
     End Function
 
 
