@@ -72,7 +72,7 @@ Partial Public Class Form1
         availableDrives = DriveInfo.GetDrives
         For Each drive In availableDrives
             If drive.IsReady Then
-                If drive.DriveType.ToString.ToLower.Equals("fixed") Or drive.DriveType.ToString.ToLower.Equals("removable") Then
+                If drive.DriveType = DriveType.Fixed Or drive.DriveType = DriveType.Removable Then
                     Dim conn As New SQLiteConnection
                     Dim cmd As New SQLiteCommand
 
