@@ -7,8 +7,6 @@ Imports System.Text
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    'my global variables
-
     'my functions
 
     'show an error message box
